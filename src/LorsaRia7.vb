@@ -703,7 +703,7 @@ Public Class LorsaRia7
 
 #Region "Settings handling"
     ''' <summary>
-    ''' Updated only by ImgSetting, AllImgSettings, WritableParams, SetImgSetting, SaveTo and Shoot.
+    ''' Updated only by ShotParam, AllImgSettings, WritableParams, SetImgSetting, SaveTo and Shoot.
     ''' Other members leave the last value unchanged.
     ''' </summary>
     Private gError As eErrors
@@ -717,7 +717,7 @@ Public Class LorsaRia7
     ''' carries the setting value when it is zero or positive and an error code when it is negative.
     ''' It is typed eErrors only to hold both.
     ''' </summary>
-    Default Public ReadOnly Property ImgSetting(ByVal ShotParamIdx As eImgSetting) As eErrors
+    Default Public ReadOnly Property ShotParam(ByVal ShotParamIdx As eImgSetting) As eErrors
         Get
             Dim r As eErrors
             r = LorsaRiaGetImgSetting(CameraHandle, ShotParamIdx)
