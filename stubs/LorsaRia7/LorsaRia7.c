@@ -32,7 +32,7 @@ enum { EV_BATTERY = 1, EV_SETTINGS = 2, EV_JPG_READY = 4, EV_DOWNLOADING = 6, EV
 enum { S_MODE, S_SHUTTER, S_APERTURE, S_ISO, S_EXPCOMP, S_METERING, S_AF, S_WB, S_QUALITY,
        S_FLASHCOMP, S_POWEROFF, S_DRIVE, S_AEB, S_COLORTEMP, NSET };
 enum { MODE_BULB = 0x107, SHUTTER_BULB = 4, WB_K = 9, DRIVE_SELF_TIMER = 0x100, QUALITY_RAW = 0x20420,
-       CF_FIRST = 0xAB0000, CF_COUNT = 20, CF_MIRROR_LOCKUP = 0xB, MAX_CONN = 16, MAX_CAMS = 16 };
+       CF_FIRST = 0xAB0000, CF_COUNT = 20, CF_MIRROR_LOCKUP = 0xB, MAX_CONN = 64, MAX_CAMS = 16 };
 
 typedef struct { uint32_t v; const char *t; uint32_t kb; } entry; /* kb: image size (quality) */
 #define T(x) { x, sizeof x / sizeof *x }
@@ -530,6 +530,11 @@ static void *shot_worker(void *arg) {
         char path[1100];
         int p;
         if (file == 1 ? strncmp(q->t, "RAW", 3) != 0 : q->v == QUALITY_RAW) continue;
+        if (file == 0 && q->v != QUALITY_RAW && !strncmp(q->t, "RAW", 3)) { /* the camera turns to the JPG */
+            pthread_mutex_unlock(&lock);
+            usleep(300000);
+            pthread_mutex_lock(&lock);
+        }
         send_event(c, h, EV_JPG_READY + file, 0, NULL);
         if (c->download != 1 || !(c->target & 2)) {
             send_event(c, h, EV_JPG_DISCARDED + file, 0, NULL);
