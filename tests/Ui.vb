@@ -44,7 +44,13 @@ Public Module Ui
     End Function
 
     Public Function MenuItem(ByVal Frm As Form, ByVal Name As String) As ToolStripMenuItem
-        Return CType(Ctl(Of MenuStrip)(Frm, "MS1").Items.Find(Name, True)(0), ToolStripMenuItem)
+        For Each Top As ToolStripMenuItem In Ctl(Of MenuStrip)(Frm, "MS1").Items
+            If Top.Name = Name Then Return Top
+            For Each Item As ToolStripItem In Top.DropDownItems
+                If Item.Name = Name Then Return CType(Item, ToolStripMenuItem)
+            Next
+        Next
+        Return Nothing
     End Function
 
     Public Function Text(ByVal Frm As Form, ByVal Name As String) As String
@@ -66,6 +72,13 @@ Public Module Ui
         Dim C As Control = Ctl(Of Control)(Frm, Name)
         Assert.True(C.Enabled, Name & " is disabled")
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {EventArgs.Empty})
+        Pump(20)
+    End Sub
+
+    ''' <summary>A right-click: the control's context menu opens on it.</summary>
+    Public Sub RightClick(ByVal C As Control)
+        Dim WM_CONTEXTMENU As Integer = &H7B
+        GetType(Control).GetMethod("WndProc", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(C, {System.Windows.Forms.Message.Create(C.Handle, WM_CONTEXTMENU, C.Handle, New IntPtr(-1))})
         Pump(20)
     End Sub
 
