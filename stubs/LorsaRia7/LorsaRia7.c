@@ -513,12 +513,13 @@ static int write_image(const char *path, int raw) {
 
 static void *shot_worker(void *arg) {
     void *h = arg;
-    connection *c = conns[(intptr_t)h - 1];
+    connection *c;
     const entry *q;
     const char *af = getenv("LORSARIA7_AF_FAIL");
     uint32_t number;
     int file, level;
     pthread_mutex_lock(&lock);
+    c = conns[(intptr_t)h - 1];
     q = find_entry(S_QUALITY, c->val[S_QUALITY]);
     if (af && !strcmp(af, "1")) {
         send_event(c, h, EV_AF_FAILED, 0, NULL);
