@@ -67,10 +67,8 @@ Public Class SettingsTests
 
     <Fact>
     Public Sub SaveTargetSwitchesBetweenPCAndCard()
-        Dim Frm As Main = StartMain("350D:5104:Ann")
         Configure(5104, NewFolder())
-        Frm.Close()
-        Frm = StartMain("350D:5104:Ann")
+        Dim Frm As Main = StartMain("350D:5104:Ann")
         Click(Frm, "PBSaveTo")
         Assert.True(Framed(Frm, "PBSaveTo"))
         Assert.Equal("0010", Buttons(Frm))

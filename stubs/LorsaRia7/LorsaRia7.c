@@ -517,7 +517,7 @@ static void *shot_worker(void *arg) {
     const entry *q;
     const char *af = getenv("LORSARIA7_AF_FAIL");
     uint32_t number;
-    int file, level;
+    int file, files = 0, level;
     pthread_mutex_lock(&lock);
     c = conns[(intptr_t)h - 1];
     q = find_entry(S_QUALITY, c->val[S_QUALITY]);
@@ -531,7 +531,7 @@ static void *shot_worker(void *arg) {
         char path[1100];
         int p;
         if (file == 1 ? strncmp(q->t, "RAW", 3) != 0 : q->v == QUALITY_RAW) continue;
-        if (file == 0 && q->v != QUALITY_RAW && !strncmp(q->t, "RAW", 3)) { /* the camera turns to the JPG */
+        if (files++) { /* the camera turns to the JPG after the CR2 */
             pthread_mutex_unlock(&lock);
             usleep(300000);
             pthread_mutex_lock(&lock);
