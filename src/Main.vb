@@ -175,6 +175,11 @@ Public Class Main
                                 ' saved notice still stands.
                                 System.Diagnostics.Process.Start(fin)
                             Catch
+                                ' Mono 6.8 finds xdg-open for a data file but never starts it: start it by name.
+                                Try
+                                    System.Diagnostics.Process.Start("xdg-open", """" & fin & """")
+                                Catch
+                                End Try
                             End Try
                         End If
                 End Select
