@@ -37,10 +37,7 @@ Public Class About
     End Sub
 
     Private Sub LblURL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LblURL.Click
-        Try
-            Diagnostics.Process.Start(sender.text)
-        Catch ex As Exception
-        End Try
+        AssociatedProgram.Open(sender.text)
     End Sub
 
     Private Sub About_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load

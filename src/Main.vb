@@ -169,18 +169,10 @@ Public Class Main
                         ' With JPEGOnly set, only JPEG saves are opened; a raw save is opened only
                         ' when JPEGOnly is off.
                         If (Not RegConfig.JPEGOnly) Or CameraEvent.EventID = eEventID.ABC_EVENT_JPG_SAVED Then
-                            Try
-                                ' Opens the file with the program the shell associates with its
-                                ' type. Any failure, such as no association, is ignored so the
-                                ' saved notice still stands.
-                                System.Diagnostics.Process.Start(fin)
-                            Catch
-                                ' Mono 6.8 finds xdg-open for a data file but never starts it: start it by name.
-                                Try
-                                    System.Diagnostics.Process.Start("xdg-open", """" & fin & """")
-                                Catch
-                                End Try
-                            End Try
+                            ' Opens the file with the program the shell associates with its
+                            ' type. Any failure, such as no association, is ignored so the
+                            ' saved notice still stands.
+                            AssociatedProgram.Open(fin)
                         End If
                 End Select
                 ' reenable all buttons

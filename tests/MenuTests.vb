@@ -74,6 +74,7 @@ Public Class MenuTests
         Dim Frm As Main = StartMain("5D:5421:Ben")
         Dim Shown As New Dictionary(Of String, String)
         Dim Copied As String = Nothing
+        Dim Opened As String = LoggingViewer()
         WhenShown("About", Sub(F)
                                For Each Name As String In {"LblVersion", "LblUsedMemory", "LblCameraName", "LblCameraType", "LblSerialNumber", "LblOwner", "LblFWVersion"}
                                    Shown(Name) = Text(F, Name)
@@ -82,6 +83,7 @@ Public Class MenuTests
                                RightClick(Owner)
                                Owner.ContextMenuStrip.Items("MICopy").PerformClick()
                                Copied = Clipboard.GetText()
+                               Click(F, "LblURL")
                                Click(F, "BtnOk")
                            End Sub)
         MenuItem(Frm, "AboutToolStripMenuItem").PerformClick()
@@ -93,6 +95,9 @@ Public Class MenuTests
         Assert.Equal("Ben", Shown("LblOwner"))
         Assert.Equal("1.1.1", Shown("LblFWVersion"))
         Assert.Equal("Ben", Copied)
+        ' The address goes to the system's browser.
+        Assert.True(WaitFor(Function() File.Exists(Opened)))
+        Assert.Equal({"http://www.photo-site.example/LorsaRia7"}, File.ReadAllLines(Opened))
         Frm.Close()
     End Sub
 End Class

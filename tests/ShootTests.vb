@@ -6,11 +6,7 @@ Public Class ShootTests
     <Fact>
     Public Sub ShootSavesTheImagesAndSaysSo()
         Dim Folder As String = NewFolder()
-        Dim Viewer As String = NewFolder()
-        File.WriteAllText(Path.Combine(Viewer, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & Viewer & "/opened" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(Viewer, "xdg-open")).WaitForExit()
-        Dim OldPath As String = Environment.GetEnvironmentVariable("PATH")
-        Environment.SetEnvironmentVariable("PATH", Viewer & ":" & OldPath)
+        Dim Opened As String = LoggingViewer()
         Dim Cfg As New RegistryConfig(Main.RegistrySectionBase & "\5201")
         Cfg.DestinationFolder = Folder
         Cfg.Save()
@@ -27,9 +23,8 @@ Public Class ShootTests
         Assert.True(Progress > 0)
         Assert.Equal({"IMG_0001.CR2", "IMG_0001.JPG"}, Directory.GetFiles(Folder).Select(Function(F) Path.GetFileName(F)).OrderBy(Function(F) F))
         Assert.True(WaitFor(Function() Enabled(Frm, "BtnShoot")))
-        Assert.True(WaitFor(Function() File.Exists(Path.Combine(Viewer, "opened"))))
-        Environment.SetEnvironmentVariable("PATH", OldPath)
-        Assert.Equal({Path.Combine(Folder, "IMG_0001.JPG")}, File.ReadAllLines(Path.Combine(Viewer, "opened")))
+        Assert.True(WaitFor(Function() File.Exists(Opened)))
+        Assert.Equal({Path.Combine(Folder, "IMG_0001.JPG")}, File.ReadAllLines(Opened))
         ' The notice clears itself after 5 s.
         Assert.True(WaitFor(Function() Message(Frm) = "", 6000))
         Frm.Close()

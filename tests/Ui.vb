@@ -39,6 +39,15 @@ Public Module Ui
         Cfg.Save()
     End Sub
 
+    ''' <summary>Puts an xdg-open on PATH that only logs what it is given; returns the log's path.</summary>
+    Public Function LoggingViewer() As String
+        Dim Viewer As String = NewFolder()
+        File.WriteAllText(Path.Combine(Viewer, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> " & Viewer & "/opened" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(Viewer, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", Viewer & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Return Path.Combine(Viewer, "opened")
+    End Function
+
     Public Function Ctl(Of T As Control)(ByVal Frm As Form, ByVal Name As String) As T
         Return CType(Frm.Controls.Find(Name, True)(0), T)
     End Function
