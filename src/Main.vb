@@ -8,9 +8,9 @@ Public Class Main
 
     ''' <summary>
     ''' Writable flags indexed by eImgSetting, replaced on every UpdateParameters call that gets
-    ''' past its error check.
+    ''' past its error check; all False until the first such call.
     ''' </summary>
-    Private EnabledControls As Boolean()
+    Private EnabledControls(eImgSetting.ABC_IMGSETTING_COLOR_TEMPERATURE) As Boolean
     ''' <summary>
     ''' Indexed by eImgSetting value. Each control's designer Tag holds the same number (mode dial
     ''' 0, shutter 1 ... colour temperature 13), and ModifiableItems_Click reads it back, so slot,
@@ -676,7 +676,7 @@ Public Class Main
         ' Filling a rectangle 4 pixels larger on each side behind it leaves a 4-pixel black frame
         ' around the control.
         rect.Inflate(4, 4)
-        e.Graphics.FillRectangle(New SolidBrush(Color.Black), rect)
+        e.Graphics.FillRectangle(Brushes.Black, rect)
     End Sub
 
 

@@ -19,9 +19,9 @@ Public Class SaveToSelection
         gRegConfig = RegConfig
         TxtDestinationFolder.Text = RegConfig.DestinationFolder
         TxtFilePrefix.Text = RegConfig.ImagePrefix
-        ' NUDDigits allows 1 to 6, so a stored 8 throws and the control stays at 1.
+        ' NUDDigits allows 1 to 6, so a stored 8 shows as 6 and a stored 0 as 1.
         Try
-            NUDDigits.Value = CDec(RegConfig.NumberOfDigits)
+            NUDDigits.Value = Math.Min(Math.Max(CDec(RegConfig.NumberOfDigits), NUDDigits.Minimum), NUDDigits.Maximum)
         Catch ex As Exception
             ' Do nothing
         End Try
@@ -42,11 +42,12 @@ Public Class SaveToSelection
     End Sub
 
     Private Sub BtnBrowse_Click(sender As Object, e As EventArgs) Handles BtnBrowse.Click
-        Dim MyFBD As New System.Windows.Forms.FolderBrowserDialog
-        MyFBD.SelectedPath = TxtDestinationFolder.Text
-        If System.Windows.Forms.DialogResult.OK = MyFBD.ShowDialog() Then
-            TxtDestinationFolder.Text = MyFBD.SelectedPath
-        End If
+        Using MyFBD As New System.Windows.Forms.FolderBrowserDialog
+            MyFBD.SelectedPath = TxtDestinationFolder.Text
+            If System.Windows.Forms.DialogResult.OK = MyFBD.ShowDialog() Then
+                TxtDestinationFolder.Text = MyFBD.SelectedPath
+            End If
+        End Using
     End Sub
 
     Private Sub BtnCancel_Click(sender As Object, e As EventArgs) Handles BtnCancel.Click

@@ -48,6 +48,7 @@ Public Class CameraEventTests
     ''' <summary>
     ''' With RAW + JPEG, once the CR2 is saved the buttons work again while the camera still sends
     ''' the JPEG: a change then finds it busy, which locks Shoot and the buttons until it is free.
+    ''' A camera busy at start locks them the same way.
     ''' </summary>
     <Fact>
     Public Sub ChangeWhileDownloadingFindsTheCameraBusy()
@@ -65,6 +66,16 @@ Public Class CameraEventTests
         Assert.True(WaitFor(Function() Enabled(Frm, "BtnShoot")))
         Assert.Equal("1111", Buttons(Frm))
         Assert.True(WaitFor(Function() Message(Frm) = "", 6000))
+        Frm.Close()
+
+        ' Busy from the start: no setting can be selected until the camera is free.
+        Frm = StartMain("350D:5303:Ann", "LORSARIA7_BUSY_MS", "1000")
+        Assert.Equal("Camera is BUSY!", Message(Frm))
+        Click(Frm, "PBModeDial")
+        Assert.Equal("0000", Buttons(Frm))
+        Assert.True(WaitFor(Function() Message(Frm) = ""))
+        Click(Frm, "PBModeDial")
+        Assert.Equal("1111", Buttons(Frm))
         Frm.Close()
     End Sub
 End Class

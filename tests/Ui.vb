@@ -11,7 +11,7 @@ Imports System.Threading
 Public Module Ui
     ''' <summary>Sets the stand-in's settings (pairs of name and value) and opens Main.</summary>
     Public Function StartMain(ByVal Cameras As String, ParamArray Settings() As String) As Main
-        For Each Name As String In {"LORSARIA7_CARD_KB", "LORSARIA7_BATTERY", "LORSARIA7_AF_FAIL"}
+        For Each Name As String In {"LORSARIA7_CARD_KB", "LORSARIA7_BATTERY", "LORSARIA7_AF_FAIL", "LORSARIA7_BUSY_MS"}
             Environment.SetEnvironmentVariable(Name, Nothing)
         Next
         Environment.SetEnvironmentVariable("LORSARIA7_CAMERAS", Cameras)

@@ -10,6 +10,7 @@
  *   LORSARIA7_CARD_KB  card size in KB (default 1048576; 0 = no card)
  *   LORSARIA7_BATTERY  shots the battery has left (default 300)
  *   LORSARIA7_AF_FAIL  1 = every shot fails to focus
+ *   LORSARIA7_BUSY_MS  the camera is busy for this many ms after connecting (unset: not busy)
  */
 #include <errno.h>
 #include <fcntl.h>
@@ -251,11 +252,24 @@ EXPORT int LorsaRiaBuildCameraList(camera_data **list) {
 }
 EXPORT void LorsaRiaReleaseCameraList(camera_data *list) { xfree(list); }
 
+/* ends the busy time after connecting; frees the connection if it was closed meanwhile */
+static void *busy_worker(void *h) {
+    connection *c;
+    usleep((useconds_t)env_number("LORSARIA7_BUSY_MS", 0) * 1000);
+    pthread_mutex_lock(&lock);
+    c = conns[(intptr_t)h - 1];
+    c->busy = 0;
+    if (c->closing) { conns[(intptr_t)h - 1] = NULL; xfree(c); }
+    pthread_mutex_unlock(&lock);
+    return NULL;
+}
+
 /* ConnectMode: 0 first available, 1 by index (Param = Idx), 2 by serial number (Param = serial) */
 EXPORT int LorsaRiaConnectToCamera(uint32_t mode, uint32_t filter, uint32_t param, void **handle) {
     camera cams[MAX_CAMS];
     int n = read_cameras(cams), i, found = -1, slot;
     connection *c;
+    pthread_t thread;
     if (mode > 2 || !handle) return INVALID_PARM;
     for (i = 0; i < n && found < 0; i++)
         if ((filter == 0 || filter == cams[i].type) &&
@@ -274,6 +288,10 @@ EXPORT int LorsaRiaConnectToCamera(uint32_t mode, uint32_t filter, uint32_t para
     c->battery = (int)env_number("LORSARIA7_BATTERY", 300);
     conns[slot] = c;
     *handle = (void *)(intptr_t)(slot + 1);
+    if (env_number("LORSARIA7_BUSY_MS", 0) > 0 && !pthread_create(&thread, NULL, busy_worker, *handle)) {
+        c->busy = 1;
+        pthread_detach(thread);
+    }
     LEAVE(OK);
 }
 
@@ -456,6 +474,7 @@ EXPORT int LorsaRiaSetDownloadMode(void *h, int mode) {
 EXPORT int LorsaRiaSetSaveTarget(void *h, int target) {
     ENTER(h);
     if (target != 2 && target != 8 && target != 10) LEAVE(INVALID_PARM);
+    if (c->busy) LEAVE(BUSY);
     c->target = target;
     LEAVE(OK);
 }
