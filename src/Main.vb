@@ -226,17 +226,22 @@ Public Class Main
 
     Private Sub LoadRegistryConfig()
         Dim ImageCounter As UInt32
+        Dim FolderValid As Boolean = True
         Dim Subkey As String = RegistrySectionBase & "\" & Camera.SerialNumber.ToString
         ' Settings are kept per camera, under RegistrySectionBase\<serial number>.
         RegConfig = New RegistryConfig(Subkey)
 
         ' make sure current destination directory exists
-        Directory.CreateDirectory(RegConfig.DestinationFolder)
-        ' CreateDirectory above does nothing for an existing folder and throws for an invalid
-        ' path. Folder and prefix are passed as one path plus the digit count: folder C:\Photos,
-        ' prefix IMG and 4 digits pass "C:\Photos\IMG" and 4. The result drives the "not valid"
-        ' message in UpdateShootingStatus.
-        SaveDataValid = Camera.SetSaveFilename(RegConfig.DestinationFolder & "\" & RegConfig.ImagePrefix, RegConfig.NumberOfDigits)
+        Try
+            Directory.CreateDirectory(RegConfig.DestinationFolder)
+        Catch ex As Exception
+            FolderValid = False
+        End Try
+        ' CreateDirectory above does nothing for an existing folder and throws for an empty or
+        ' invalid path, which then counts as not valid. Folder and prefix are passed as one path
+        ' plus the digit count: folder C:\Photos, prefix IMG and 4 digits pass "C:\Photos\IMG"
+        ' and 4. The result drives the "not valid" message in UpdateShootingStatus.
+        SaveDataValid = FolderValid And Camera.SetSaveFilename(RegConfig.DestinationFolder & "\" & RegConfig.ImagePrefix, RegConfig.NumberOfDigits)
 
         ImageCounter = Camera.ImageCounter
 

@@ -41,6 +41,18 @@ Public Class MenuTests
         MenuItem(Frm, "DestinationFolderToolStripMenuItem").PerformClick()
         Assert.False(Enabled(Frm, "BtnShoot"))
         Assert.True(WaitFor(Function() Message(Frm) = "Destionation folder/filename is not valid", 6000))
+
+        ' An empty folder can't be made: not valid either, and the next start says so too.
+        WhenShown("SaveToSelection", Sub(F)
+                                         Ctl(Of TextBox)(F, "TxtDestinationFolder").Text = ""
+                                         Ctl(Of TextBox)(F, "TxtFilePrefix").Text = "IMG_"
+                                         Click(F, "BtnOK")
+                                     End Sub)
+        MenuItem(Frm, "DestinationFolderToolStripMenuItem").PerformClick()
+        Frm.Close()
+        Frm = StartMain("350D:5401:Ann")
+        Assert.False(Enabled(Frm, "BtnShoot"))
+        Assert.Equal("Destionation folder/filename is not valid", Message(Frm))
         Frm.Close()
     End Sub
 
