@@ -557,7 +557,6 @@ Public Class LorsaRia7
     Public Shared ReadOnly Property Version() As String
         Get
 
-            Dim myVersion As String
             Dim myBuild As UInt32
 
             Dim major As UInt32
@@ -566,9 +565,7 @@ Public Class LorsaRia7
             LorsaRiaGetVersion(major, minor, myBuild)
             ' The minor part is padded to two digits, so major 2, minor 5, build 31 gives
             ' "2.05.31".
-            myVersion = major.ToString() & "." & minor.ToString("00") & "." & myBuild
-
-            Return myVersion
+            Return major.ToString() & "." & minor.ToString("00") & "." & myBuild
         End Get
     End Property
 
@@ -621,8 +618,6 @@ Public Class LorsaRia7
         ' registered.
         ret = LorsaRiaConnectToCamera(ConnectMode, Filter, Param, CameraHandle)
         If IsError(ret) Then
-            Dim Err As eErrors
-            Err = ret
             Throw New System.Exception(ret.ToString())
         End If
         ' The callback is registered only once a connection exists, so events can start arriving

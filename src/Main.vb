@@ -47,10 +47,8 @@ Public Class Main
 #Region "Form Entry/Exit"
     Private Sub Main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim CameraIndex As UInt32
-        Dim SNString As String
         Dim CameraMode As eConnectMode
         Dim CameraInfo As sCameraData()
-        Dim ex As Exception
 
         ' define the ControlArray (the controls to show when a parameter has been selected)
         ControlArray = {PBModeDial, LblShutterSpeed, LblAperture, LblISO, _
@@ -95,7 +93,7 @@ Public Class Main
         Try
             ' Any exception here is reported as camera not found.
             Camera = New LorsaRia7(CameraMode, CameraIndex)
-        Catch ex
+        Catch
             MsgBox("Camera not found!", vbExclamation)
             Me.Close()
             Exit Sub
