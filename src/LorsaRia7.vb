@@ -607,8 +607,8 @@ Public Class LorsaRia7
 
 #Region "Lifetime"
     Public Sub New(ByVal ConnectMode As eConnectMode, ByVal Param As UInt32)
-        ' Passes filter 0, which is both ABCTYPE_UNKNOWN and ABCTYPE_ALL.
-        Me.New(ConnectMode, 0, Param)
+        ' ABCTYPE_ALL shares the value 0 with ABCTYPE_UNKNOWN.
+        Me.New(ConnectMode, eCameraType.ABCTYPE_ALL, Param)
     End Sub
 
     Public Sub New(ByVal ConnectMode As eConnectMode, ByVal Filter As eCameraType, ByVal Param As UInt32)

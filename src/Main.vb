@@ -143,7 +143,7 @@ Public Class Main
             Case eEventID.ABC_EVENT_BATTERY_STATUS_CHANGED
                 UpdateBattery(CameraEvent.EventSize)
                 ' lock the app in case the battery becomes SHUTDOWN
-                If CameraEvent.EventSize <= 3 Then
+                If CameraEvent.EventSize <= eBatteryStatus.ABC_BATTERY_LOW Then
                     ' Camera disabled due to battery status
                     ShowNotification("Low Battery!", False)
                     ' Nothing in this form resets gCameraDisconnected, so after a low battery
@@ -313,31 +313,31 @@ Public Class Main
         ' The index must follow the key order of ILModeDial in the designer; an unknown code
         ' leaves the picture empty.
         Select Case sp(eImgSetting.ABC_IMGSETTING_MODE_DIAL)
-            Case &H0 ' Auto
+            Case eSPModeDial.ABC_DIALMODE_AUTO
                 pn = 0
-            Case &H101 ' Program
+            Case eSPModeDial.ABC_DIALMODE_PROGRAM
                 pn = 1
-            Case &H102 ' Shutter priority
+            Case eSPModeDial.ABC_DIALMODE_Tv
                 pn = 2
-            Case &H103 ' Aperture priority
+            Case eSPModeDial.ABC_DIALMODE_Av
                 pn = 3
-            Case &H104 ' Manual
+            Case eSPModeDial.ABC_DIALMODE_MANUAL
                 pn = 4
-            Case &H105 ' A-DEP
+            Case eSPModeDial.ABC_DIALMODE_A_DEP
                 pn = 5
-            Case &H800 ' Portrait
+            Case eSPModeDial.ABC_DIALMODE_PORTRAIT
                 pn = 6
-            Case &H200 ' Landscape
+            Case eSPModeDial.ABC_DIALMODE_LANDSCAPE
                 pn = 7
-            Case &HA00 ' Closeup
+            Case eSPModeDial.ABC_DIALMODE_CLOSEUP
                 pn = 8
-            Case &H900 ' Sports
+            Case eSPModeDial.ABC_DIALMODE_SPORTS
                 pn = 9
-            Case &H500 ' Night portrait
+            Case eSPModeDial.ABC_DIALMODE_NIGHT_PORTRAIT
                 pn = 10
-            Case &HF00 ' No flash
+            Case eSPModeDial.ABC_DIALMODE_NO_FLASH
                 pn = 11
-            Case &H107 ' Bulb
+            Case eSPModeDial.ABC_DIALMODE_BULB
                 pn = 12
                 ShutterSpeedWritable = False
             Case Else
@@ -352,23 +352,23 @@ Public Class Main
 
         ' D1 Update WhiteBalance
         Select Case sp(eImgSetting.ABC_IMGSETTING_WHITE_BALANCE)
-            Case 0 ' Auto
+            Case eSPWhiteBalance.ABC_WB_AUTO
                 pn = 0
-            Case 1 ' Daylight
+            Case eSPWhiteBalance.ABC_WB_DAY_LIGHT
                 pn = 1
-            Case 2 ' Cloudy
+            Case eSPWhiteBalance.ABC_WB_CLOUDY
                 pn = 2
-            Case 3 ' Tungsten
+            Case eSPWhiteBalance.ABC_WB_TUNGSTEN
                 pn = 3
-            Case 4 ' Fluorescent
+            Case eSPWhiteBalance.ABC_WB_FLUORESCENT
                 pn = 4
-            Case 5 ' Flash
+            Case eSPWhiteBalance.ABC_WB_FLASH
                 pn = 5
-            Case 6 ' Custom
+            Case eSPWhiteBalance.ABC_WB_CUSTOM
                 pn = 6
-            Case 8 ' Shade
+            Case eSPWhiteBalance.ABC_WB_SHADE
                 pn = 7
-            Case 9 ' Color temperature
+            Case eSPWhiteBalance.ABC_WB_K
                 pn = 8
             Case Else
                 pn = -1
@@ -388,7 +388,7 @@ Public Class Main
 
         DeselectIfNotEnabled(eImgSetting.ABC_IMGSETTING_WHITE_BALANCE)
 
-        If sp(eImgSetting.ABC_IMGSETTING_WHITE_BALANCE) <> 9 Then
+        If sp(eImgSetting.ABC_IMGSETTING_WHITE_BALANCE) <> eSPWhiteBalance.ABC_WB_K Then
             LblColorTemp.Text = ""
         Else
             LblColorTemp.Text = sp(eImgSetting.ABC_IMGSETTING_COLOR_TEMPERATURE)
@@ -399,13 +399,13 @@ Public Class Main
 
         ' D2 Update MeteringMode
         Select Case sp(eImgSetting.ABC_IMGSETTING_METERING)
-            Case 3 ' Evaluative
+            Case eSPMetering.ABC_METERING_EVALUATIVE
                 pn = 0
-            Case 4 ' Partial
+            Case eSPMetering.ABC_METERING_PARTIAL
                 pn = 1
-            Case 5 ' Center weighted
+            Case eSPMetering.ABC_METERING_CENTER_WEIGHTED
                 pn = 2
-            Case 1 ' Spot
+            Case eSPMetering.ABC_METERING_SPOT
                 pn = 3
             Case Else
                 pn = -1
@@ -427,31 +427,31 @@ Public Class Main
 
         ' D3 - D4 Update Picture setting
         Select Case sp(eImgSetting.ABC_IMGSETTING_PICTURE_QUALITY)
-            Case &H10320 ' Large fine
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_L_FINE
                 pn = 0
-            Case &H10220 ' Large normal
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_L_NORMAL
                 pn = 1
-            Case &H1010320 ' Medium fine
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_M_FINE
                 pn = 2
-            Case &H1010220 ' Medium normal
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_M_NORMAL
                 pn = 3
-            Case &H2010320 ' Small fine
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_S_FINE
                 pn = 4
-            Case &H2010220 ' Small normal
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_S_NORMAL
                 pn = 5
-            Case &H123420 ' RAW + Large fine
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_RAW_L_FINE
                 pn = 6
-            Case &H122420 ' RAW + Large normal
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_RAW_L_NORMAL
                 pn = 7
-            Case &H10123420 ' RAW + Medium fine
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_RAW_M_FINE
                 pn = 8
-            Case &H10122420 ' RAW + Medium normal
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_RAW_M_NORMAL
                 pn = 9
-            Case &H20123420 ' RAW + Small fine
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_RAW_S_FINE
                 pn = 10
-            Case &H20122420 ' RAW + Small normal
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_RAW_S_NORMAL
                 pn = 11
-            Case &H20420 ' RAW only
+            Case eSPPictureQuality.ABC_PICTUREQUALITY_RAW
                 pn = 12
             Case Else
                 pn = -1
@@ -503,11 +503,11 @@ Public Class Main
 
         ' D39 Update drive mode
         Select Case sp(eImgSetting.ABC_IMGSETTING_DRIVE_MODE)
-            Case &H0 ' Single shot
+            Case eSPDriveMode.ABC_DRIVEMODE_SINGLE
                 i = 0
-            Case &H1 ' Continuous shot
+            Case eSPDriveMode.ABC_DRIVEMODE_CONTINUOUS
                 i = 1
-            Case &H100 ' Self-timer
+            Case eSPDriveMode.ABC_DRIVEMODE_SELF_TIMER
                 i = 2
             Case Else
                 i = -1
@@ -724,10 +724,10 @@ Public Class Main
 
                 If Not IsNothing(ValueList) Then
                     SelectedValue = Camera.ShotParam(SelSoundIdx)
-                    ' The value 4 is tested the same way in iChangeParameter; both checks must use
-                    ' the same value.
+                    ' BULB is tested the same way in iChangeParameter; both checks must use the
+                    ' same value.
                     If SelSoundIdx = eImgSetting.ABC_IMGSETTING_SHUTTER_SPEED And _
-                       SelectedValue = 4 And _
+                       SelectedValue = eSPShutterSpeed3.ABC_SHUTTERSPEED3_BULB And _
                        Not MIAllowBulbSelection.Checked Then
                         ' If Bulb is the selected shutter speed and BULB mode
                         ' is forbidden then allow ONLY the change to the previous value
@@ -861,7 +861,7 @@ Public Class Main
                     AndAlso Not MIAllowBulbSelection.Checked _
                     AndAlso ChangeType = eSetType.Change _
                     AndAlso ChangeValue = 1 _
-                    AndAlso Camera.ShotParam(eImgSetting.ABC_IMGSETTING_SHUTTER_SPEED) = 4 Then
+                    AndAlso Camera.ShotParam(eImgSetting.ABC_IMGSETTING_SHUTTER_SPEED) = eSPShutterSpeed3.ABC_SHUTTERSPEED3_BULB Then
                     ' if the change is from maximum (BULB) to the first value available
                     ChangeType = eSetType.First
                     ChangeValue = 0

@@ -73,9 +73,9 @@ Public Class SaveToSelection
     ''' </summary>
     Private Sub RBViewX_CheckedChanged(sender As Object, e As EventArgs) Handles RBView0.CheckedChanged, RBView1.CheckedChanged
         If sender.checked = True Then
-            If RBView0.Checked Then ViewOption = 0
+            If RBView0.Checked Then ViewOption = RegistryConfig.eViewImageMode.DoNotShow
             If RBView1.Checked Then
-                ViewOption = 1
+                ViewOption = RegistryConfig.eViewImageMode.DefaultImageViewer
                 CkDefaultViewJPGOnly.Enabled = True
             Else
                 CkDefaultViewJPGOnly.Enabled = False
