@@ -577,30 +577,30 @@ Public Class LorsaRia7
     Public Shared Function GetConnectedCameras() As sCameraData()
         Dim cam() As sCameraData
         Dim i As Integer
-        Dim ic As Integer
-        Dim its As IntPtr
+        Dim CameraCount As Integer
+        Dim ListPtr As IntPtr
 
 
-        ic = LorsaRiaBuildCameraList(its)
+        CameraCount = LorsaRiaBuildCameraList(ListPtr)
         ' Returns Nothing, not an empty array, both on error and when no camera is connected.
         ' Callers must check for Nothing.
-        If (IsError(ic) Or (ic = 0)) Then Return Nothing
+        If (IsError(CameraCount) Or (CameraCount = 0)) Then Return Nothing
 
         'If the device list is right to be built, then the information should be retrieved
         '(the list is kept in the library layer; the handle received does not
         'need to be used by the application; all the information should be extracted
         'in the device information structure)...
-        ReDim cam(ic - 1)
+        ReDim cam(CameraCount - 1)
         For i = 0 To cam.Length - 1
-            ' Entries sit back to back in native memory. Entry i starts at its + i *
-            ' Marshal.SizeOf(sCameraData), so with a size S the third camera is read at its + 2*S.
+            ' Entries sit back to back in native memory. Entry i starts at ListPtr + i *
+            ' Marshal.SizeOf(sCameraData), so with a size S the third camera is read at ListPtr + 2*S.
             ' PtrToStructure copies each entry into a managed structure.
-            cam(i) = Marshal.PtrToStructure(its + (Marshal.SizeOf(GetType(sCameraData)) * i), GetType(sCameraData))
+            cam(i) = Marshal.PtrToStructure(ListPtr + (Marshal.SizeOf(GetType(sCameraData)) * i), GetType(sCameraData))
         Next
 
         ' Released only after every entry has been copied. The returned array does not depend on
         ' the native list.
-        LorsaRiaReleaseCameraList(its)
+        LorsaRiaReleaseCameraList(ListPtr)
         Return cam
     End Function
 #End Region
@@ -622,7 +622,7 @@ Public Class LorsaRia7
         End If
         ' The callback is registered only once a connection exists, so events can start arriving
         ' as soon as this line runs.
-        LorsaRiaRegisterNotificationCB(CameraHandle, MyNotFunc)
+        LorsaRiaRegisterNotificationCB(CameraHandle, NotificationCB)
         gError = eErrors.ABC_RETVAL_OK
     End Sub
 
@@ -890,7 +890,7 @@ Public Class LorsaRia7
     ''' it. A delegate created inline for the registration call could be garbage collected while the
     ''' camera is still sending events.
     ''' </summary>
-    Private MyNotFunc As ABC_NOTIFICATION_CB = AddressOf NotificationFunction
+    Private NotificationCB As ABC_NOTIFICATION_CB = AddressOf NotificationFunction
 
     ''' <summary>
     ''' Called from native code for every camera event. The native record is copied into a public

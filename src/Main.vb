@@ -2,7 +2,7 @@ Imports System.IO
 Imports FenteNia.LorsaRia7
 
 Public Class Main
-    Private Delegate Sub DlgInvokeCameraElement(ByRef CameraEvent As sEvent)
+    Private Delegate Sub DlgInvokeCameraEvent(ByRef CameraEvent As sEvent)
 
     Private WithEvents Camera As LorsaRia7
 
@@ -125,13 +125,13 @@ Public Class Main
         ' Invoke runs the handler on the UI thread and blocks until it returns. A ByRef argument
         ' does not come back through Invoke, so the event travels in an array and is copied back
         ' below; that is how Handled reaches the camera.
-        Me.Invoke(New DlgInvokeCameraElement(AddressOf InvokeCameraElement), args)
-        ' Without this copy the Handled flag set in InvokeCameraElement would be lost.
+        Me.Invoke(New DlgInvokeCameraEvent(AddressOf InvokeCameraEvent), args)
+        ' Without this copy the Handled flag set in InvokeCameraEvent would be lost.
         CameraEvent = args(0)
     End Sub
 
-    Private Sub InvokeCameraElement(ByRef CameraEvent As sEvent)
-        Dim fin As String
+    Private Sub InvokeCameraEvent(ByRef CameraEvent As sEvent)
+        Dim SavedFile As String
         ' Every event is marked handled, including IDs not listed below.
         CameraEvent.Handled = True
         Select Case CameraEvent.EventID
@@ -159,8 +159,8 @@ Public Class Main
 
             Case eEventID.ABC_EVENT_JPG_SAVED, eEventID.ABC_EVENT_CR2_SAVED
                 ' image has been saved
-                fin = LorsaRia7.GetTextForEvent(CameraEvent)
-                ShowNotification("Image saved: " & Path.GetFileName(fin), True)
+                SavedFile = LorsaRia7.GetTextForEvent(CameraEvent)
+                ShowNotification("Image saved: " & Path.GetFileName(SavedFile), True)
                 ' display image if so desired
                 Select Case RegConfig.ViewImageMode
                     Case RegistryConfig.eViewImageMode.DefaultImageViewer
@@ -170,7 +170,7 @@ Public Class Main
                             ' Opens the file with the program the shell associates with its
                             ' type. Any failure, such as no association, is ignored so the
                             ' saved notice still stands.
-                            AssociatedProgram.Open(fin)
+                            AssociatedProgram.Open(SavedFile)
                         End If
                 End Select
                 ' reenable all buttons
@@ -649,21 +649,21 @@ Public Class Main
     ' Paint the attenction box around a selected item
     Private Sub DisplayPanel_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles DisplayPanel.Paint
 
-        Dim SelSoundIdx As Integer = SelectedControlIdx
+        Dim SelIdx As Integer = SelectedControlIdx
 
         ' Camera may still be Nothing if the panel paints before a camera has been created.
         If gShutterOpen Or (Not IsNothing(Camera) AndAlso (Camera.CameraError <> eErrors.ABC_RETVAL_OK)) Then
-            SelSoundIdx = cSELIDX_NONE
+            SelIdx = cSELIDX_NONE
         End If
 
         Dim obj As Control
-        Select Case SelSoundIdx
+        Select Case SelIdx
             Case Is >= 0
                 ' A selection on a setting that became read-only is kept but not drawn.
-                If Not EnabledControls(SelSoundIdx) Then
+                If Not EnabledControls(SelIdx) Then
                     obj = Nothing
                 Else
-                    obj = ControlArray(SelSoundIdx)
+                    obj = ControlArray(SelIdx)
                 End If
             Case cSELIDX_SAVETO
                 obj = PBSaveTo
@@ -686,14 +686,14 @@ Public Class Main
     Private Sub EnableDisableChangeButtons()
         Dim SelectedValue As UInt32
         Dim ValueList As UInt32()
-        Dim SelSoundIdx As Integer = SelectedControlIdx
+        Dim SelIdx As Integer = SelectedControlIdx
 
         ' if the camera is shooting no changes are allowed
         If gShutterOpen Or Camera.CameraError <> eErrors.ABC_RETVAL_OK Or gCameraDisconnected Then
-            SelSoundIdx = cSELIDX_NONE
+            SelIdx = cSELIDX_NONE
         End If
 
-        Select Case SelSoundIdx
+        Select Case SelIdx
             ' disnable ALL buttons
             Case cSELIDX_NONE
                 BtnFirst.Enabled = False
@@ -720,13 +720,13 @@ Public Class Main
 
                 ' adjusts value for selected parameter
             Case Else
-                ValueList = Camera.ShotParamValueList(SelSoundIdx)
+                ValueList = Camera.ShotParamValueList(SelIdx)
 
                 If Not IsNothing(ValueList) Then
-                    SelectedValue = Camera.ShotParam(SelSoundIdx)
+                    SelectedValue = Camera.ShotParam(SelIdx)
                     ' BULB is tested the same way in iChangeParameter; both checks must use the
                     ' same value.
-                    If SelSoundIdx = eImgSetting.ABC_IMGSETTING_SHUTTER_SPEED And _
+                    If SelIdx = eImgSetting.ABC_IMGSETTING_SHUTTER_SPEED And _
                        SelectedValue = eSPShutterSpeed3.ABC_SHUTTERSPEED3_BULB And _
                        Not MIAllowBulbSelection.Checked Then
                         ' If Bulb is the selected shutter speed and BULB mode
@@ -903,7 +903,7 @@ Public Class Main
     Private Sub DestinationFolderToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DestinationFolderToolStripMenuItem.Click
         Dim SSD As New SaveToSelection
 
-        SSD.SaveToSelection_Load(Me, RegConfig)
+        SSD.ShowSelection(Me, RegConfig)
         If SSD.DialogResult <> DialogResult.OK Then Exit Sub
 
         ' if everything goes well then reload camera parameters and verify if

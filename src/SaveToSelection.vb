@@ -15,7 +15,7 @@ Public Class SaveToSelection
     ''' Fills the controls from RegConfig and shows the dialog modally. OK writes the choices into
     ''' this same object and saves them.
     ''' </summary>
-    Public Sub SaveToSelection_Load(ByVal Parent As Form, ByRef RegConfig As RegistryConfig)
+    Public Sub ShowSelection(ByVal Parent As Form, ByRef RegConfig As RegistryConfig)
         gRegConfig = RegConfig
         TxtDestinationFolder.Text = RegConfig.DestinationFolder
         TxtFilePrefix.Text = RegConfig.ImagePrefix
